@@ -119,7 +119,7 @@ abortpoint:
             Dim await As New Regex("(?:\b(?:(?:http|https)://|www\.)[\d.a-z-]+\.[a-z]{2,6}(?:/[!$'()*+,._a-z-]+){0,9}(?:/[!$'()*+,._a-z-]+)?(?:\?[!$&'()*+,.=_a-z-]*)?)+", RegexOptions.IgnoreCase)
             MyMatch = await.Match(s)
             Do While MyMatch.Success
-                If MyMatch.Value.Contains("http://") Then
+                If MyMatch.Value.Contains("://") Then
                     finalstringarray.Append(MyMatch.Value)
                 Else
                     finalstringarray.Append("http://" & MyMatch.Value)
