@@ -38,6 +38,7 @@ Public Class FromUrl
             Dim crawldata As TypeClass.crawldata = crawlurl.crawl(crawllist.GetString(num))
             num = num + 1
             If crawldata.result = True Then
+                pagescrawled = pagescrawled + 1
                 If vecdata.wholedir = True Then
                     For counter = 0 To crawldata.unspideredlist.Count - 1
                         crawllist.Append(crawldata.unspideredlist.GetString(counter))
@@ -54,7 +55,6 @@ Public Class FromUrl
                 System.Threading.Thread.Sleep(vecdata.waittime * 1000)
             End If
         Loop
-        pagescrawled = num
     End Sub
 
     Private Sub worker_ProgressChanged(ByVal sender As Object, ByVal e As ProgressChangedEventArgs) Handles worker.ProgressChanged

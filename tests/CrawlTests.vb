@@ -37,6 +37,7 @@ Public Class CrawlTests
         Assert.Equal({"http://www.alpha.test/about.html", "https://www.bravo.test", "http://www.charlie.test"}, Enumerable.Range(0, links.Count).Select(Function(i) links.GetString(i)))
         Dim form As Form1 = RunTask(NewForm(), "mode:2" & vbLf & "filename:" & list & vbLf & "avoidpattern:" & vbLf & Patterns)
         Assert.Equal({"office@charlie.test", "support@alpha.test"}, Addresses(form))
+        Assert.EndsWith("2 pages crawled." & vbCrLf, form.Status.Text)
     End Sub
 
     <Fact>
