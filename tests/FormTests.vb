@@ -14,6 +14,15 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub ExtractEmailFindsEachAddressOnceInTextOrFile()
+        Dim text As String = "ann@alpha.test, Bob.B@beta.test; ann@alpha.test and not@home"
+        Dim extract As New DetectExtractEmail
+        For Each found As Chilkat.StringArray In {extract.extractemail(text, False), extract.extractemail(TempFile("text.txt", text), True)}
+            Assert.Equal({"ann@alpha.test", "Bob.B@beta.test"}, Enumerable.Range(0, found.Count).Select(Function(i) found.GetString(i)))
+        Next
+    End Sub
+
+    <Fact>
     Public Sub UpdateListViewAddsOnlyNewWellFormedRows()
         Dim form As Form1 = NewForm()
         Dim update As New UpdateListViewClass
