@@ -2,10 +2,13 @@ Imports ValidEmailCollectorSearch
 
 ''' <summary>Modes 1 to 4 and Stop, against stubs/WebStandIn through .NET's proxy setting.</summary>
 Public Class CrawlTests
+    Implements IDisposable
     Private Const Patterns As String = "outboundpattern:" & vbLf & "mustpattern:" & vbLf & "responsesize:500" & vbLf & "responsetime:10" & vbLf
 
-    Public Sub New()
-        UseWebStandIn()
+    Private ReadOnly web As Net.Sockets.TcpListener = StartWebStandIn()
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        web.Stop()
     End Sub
 
     Private Function Urls(ByVal form As Form1) As String()

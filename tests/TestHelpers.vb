@@ -3,8 +3,6 @@ Imports ValidEmailCollectorSearch
 
 ''' <summary>Reaches Form1's default instance on the test's thread, runs task files and waits for their end.</summary>
 Module TestHelpers
-    Private webport As Integer = 0
-
     ''' <summary>A fresh Form1 whose BackgroundWorker events come back to this thread.</summary>
     Function NewForm() As Form1
         Threading.SynchronizationContext.SetSynchronizationContext(New WindowsFormsSynchronizationContext())
@@ -44,15 +42,13 @@ Module TestHelpers
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(button, New Object() {EventArgs.Empty})
     End Sub
 
-    ''' <summary>Points .NET's proxy at stubs/WebStandIn, started once on a free loopback port.</summary>
-    Sub UseWebStandIn()
-        If webport = 0 Then
-            Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
-            probe.Start()
-            webport = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
-            probe.Stop()
-            WebStandIn.Program.Start(webport, IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sites"))
-        End If
-        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("127.0.0.1", webport)
-    End Sub
+    ''' <summary>Starts stubs/WebStandIn on a free loopback port and points .NET's proxy at it.</summary>
+    Function StartWebStandIn() As Net.Sockets.TcpListener
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port As Integer = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+        Net.WebRequest.DefaultWebProxy = New Net.WebProxy("127.0.0.1", port)
+        Return WebStandIn.Program.Start(port, IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "sites"))
+    End Function
 End Module

@@ -23,7 +23,14 @@ Public Module Program
                 Try
                     Do
                         Dim client As TcpClient = listener.AcceptTcpClient()
-                        Threading.ThreadPool.QueueUserWorkItem(Sub() Answer(client, sites))
+                        ' A connection the client drops ends only its own answer.
+                        Threading.ThreadPool.QueueUserWorkItem(
+                            Sub()
+                                Try
+                                    Answer(client, sites)
+                                Catch ex As Exception
+                                End Try
+                            End Sub)
                     Loop
                 Catch ex As SocketException
                 End Try
