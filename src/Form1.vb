@@ -23,7 +23,11 @@ Public Class Form1
         setsavecontrols(False)
         FromUrl.aborttask = False
         Select Case vecdata.operatemode
-            Case 1
+            Case 1, 4
+                If vecdata.operatemode = 4 Then
+                    vecdata.wholedir = True
+                    vecdata.outbound = True
+                End If
                 Dim urllist As New Chilkat.StringArray
                 urllist.Append(vecdata.weburl)
                 Dim fromurl As New FromUrl
@@ -40,13 +44,6 @@ Public Class Form1
                     links.Append(binglinks.GetString(counter))
                 Next
                 getlinks.crawlsearchengine(links, vecdata)
-            Case 4
-                vecdata.wholedir = True
-                vecdata.outbound = True
-                Dim urllist As New Chilkat.StringArray
-                urllist.Append(vecdata.weburl)
-                Dim fromurl As New FromUrl
-                fromurl.crawlfromsearchengine(vecdata, urllist)
             Case 5
                 detectextract.starttask(vecdata)
             Case Else
