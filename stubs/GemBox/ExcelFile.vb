@@ -9,12 +9,12 @@ Namespace GemBox.Spreadsheet
 
         ''' <summary>Writes the first sheet, one line a row from column A to the last column used.</summary>
         Public Sub SaveCsv(ByVal fileName As String, ByVal csvType As CsvType)
-            Dim sheet As ExcelWorksheet = Worksheets.Items(0)
+            Dim grid(,) As String = Worksheets.Items(0).Grid()
             Dim text As New System.Text.StringBuilder
-            For row As Integer = 0 To sheet.LastRow
+            For row As Integer = 0 To grid.GetUpperBound(0)
                 Dim values As New List(Of String)
-                For column As Integer = 0 To sheet.LastColumn
-                    Dim value As String = sheet.Text(row, column)
+                For column As Integer = 0 To grid.GetUpperBound(1)
+                    Dim value As String = If(grid(row, column), "")
                     If value.IndexOfAny(New Char() {","c, """"c, ControlChars.Cr, ControlChars.Lf}) >= 0 Then
                         value = """" & value.Replace("""", """""") & """"
                     End If
@@ -80,20 +80,16 @@ Namespace GemBox.Spreadsheet
             Return New Integer() {CInt(reference.Substring(i)) - 1, column - 1}
         End Function
 
-        Friend Function LastRow() As Integer
-            Return If(CellsByName.Count = 0, -1, CellsByName.Keys.Max(Function(k) Position(k)(0)))
-        End Function
-
-        Friend Function LastColumn() As Integer
-            Return If(CellsByName.Count = 0, -1, CellsByName.Keys.Max(Function(k) Position(k)(1)))
-        End Function
-
-        Friend Function Text(ByVal row As Integer, ByVal column As Integer) As String
+        ''' <summary>The cells' text by row and column, from A1 to the last row and column used.</summary>
+        Friend Function Grid() As String(,)
+            Dim positions = CellsByName.ToDictionary(Function(c) c.Key, Function(c) Position(c.Key))
+            Dim rows As Integer = If(positions.Count = 0, 0, positions.Values.Max(Function(p) p(0)) + 1)
+            Dim columns As Integer = If(positions.Count = 0, 0, positions.Values.Max(Function(p) p(1)) + 1)
+            Dim cells(rows - 1, columns - 1) As String
             For Each cell As KeyValuePair(Of String, ExcelCell) In CellsByName
-                Dim position() As Integer = ExcelWorksheet.Position(cell.Key)
-                If position(0) = row AndAlso position(1) = column Then Return Convert.ToString(cell.Value.Value)
+                cells(positions(cell.Key)(0), positions(cell.Key)(1)) = Convert.ToString(cell.Value.Value)
             Next
-            Return ""
+            Return cells
         End Function
     End Class
 
