@@ -2,7 +2,7 @@ Public Class UpdateListViewClass
 
     ''' <summary>
     ''' Expects s as "address,mxresult,fullresult,source", and a first field of "none" means nothing
-    ''' to add. A row is added only when FindItemWithText finds nothing for the address. Too few
+    ''' to add. A row is added only when no listed address equals it whole (not as a prefix). Too few
     ''' fields, or an address without "@", throws inside the Try, and the empty Catch drops that
     ''' input without adding a row.
     ''' </summary>
@@ -13,7 +13,7 @@ Public Class UpdateListViewClass
             If s = "none" Then
                 Exit Sub
             End If
-            If Form1.ListViewEx1.FindItemWithText(emaillistarray(0)) Is Nothing Then
+            If Form1.ListViewEx1.Items.Count = 0 OrElse Form1.ListViewEx1.FindItemWithText(emaillistarray(0), False, 0, False) Is Nothing Then
                 Dim item As New ListViewItem()
                 item.Text = s
                 ' The second column is the text before the first "@". The domain column added
