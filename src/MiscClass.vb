@@ -22,10 +22,10 @@ Public Class MiscClass
         End Select
 
 
-        ' The caret moves to the end before the line break is added.
+        ' The line break is added before the caret moves to the end, as setting Text puts the caret at the start.
+        updatecontrol.Text = updatecontrol.Text & vbCrLf
         updatecontrol.SelectionStart = updatecontrol.Text.Length
         updatecontrol.ScrollToCaret()
-        updatecontrol.Text = updatecontrol.Text & vbCrLf
 
 
     End Sub
