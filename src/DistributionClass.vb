@@ -1,6 +1,6 @@
 Imports Chilkat
 Public Class DistributionClass
-    Public Function calcuatearr(ByVal urllist As StringArray, ByVal arrpos As Integer, ByVal totalconn As Integer) As StringArray
+    Public Function calculatearr(ByVal urllist As StringArray, ByVal arrpos As Integer, ByVal totalconn As Integer) As StringArray
         Dim calcurllist As New StringArray
         Dim counter As Integer
         Dim maxval As Integer

@@ -61,29 +61,24 @@ Public Class GetLinksFromEngine
     ''' Must not be called while any worker is still busy, because RunWorkerAsync on a busy
     ''' BackgroundWorker throws InvalidOperationException.
     ''' </summary>
-    Public Sub crawlsearchengine(ByVal cha1 As StringArray, ByVal vecdata As TypeClass.vecdata)
+    Public Sub crawlsearchengine(ByVal searchurllist As StringArray, ByVal vecdata As TypeClass.vecdata)
         vecdata1 = vecdata
-        Dim chfilter1, chfilter2, chfilter3, chfilter4, chfilter5 As Chilkat.StringArray
+        Dim urlshare1, urlshare2, urlshare3, urlshare4, urlshare5 As Chilkat.StringArray
 
-        Dim dcfilter As New DistributionClass
-        Dim dcfilter1 As New DistributionClass
-        Dim dcfilter2 As New DistributionClass
-        Dim dcfilter3 As New DistributionClass
-        Dim dcfilter4 As New DistributionClass
+        Dim distribution As New DistributionClass
 
-        ' Index k out of 5 picks the k-th share of cha1 for worker k+1, and all five calls use the
-        ' same DistributionClass instance.
-        chfilter1 = dcfilter.calcuatearr(cha1, 0, 5)
-        chfilter2 = dcfilter.calcuatearr(cha1, 1, 5)
-        chfilter3 = dcfilter.calcuatearr(cha1, 2, 5)
-        chfilter4 = dcfilter.calcuatearr(cha1, 3, 5)
-        chfilter5 = dcfilter.calcuatearr(cha1, 4, 5)
+        ' Index k out of 5 picks the k-th share of searchurllist for worker k+1.
+        urlshare1 = distribution.calculatearr(searchurllist, 0, 5)
+        urlshare2 = distribution.calculatearr(searchurllist, 1, 5)
+        urlshare3 = distribution.calculatearr(searchurllist, 2, 5)
+        urlshare4 = distribution.calculatearr(searchurllist, 3, 5)
+        urlshare5 = distribution.calculatearr(searchurllist, 4, 5)
 
-        worker1.RunWorkerAsync(chfilter1)
-        worker2.RunWorkerAsync(chfilter2)
-        worker3.RunWorkerAsync(chfilter3)
-        worker4.RunWorkerAsync(chfilter4)
-        worker5.RunWorkerAsync(chfilter5)
+        worker1.RunWorkerAsync(urlshare1)
+        worker2.RunWorkerAsync(urlshare2)
+        worker3.RunWorkerAsync(urlshare3)
+        worker4.RunWorkerAsync(urlshare4)
+        worker5.RunWorkerAsync(urlshare5)
 
         ' Started last so every query worker is already busy; started earlier, it could see a
         ' worker that has not started yet as finished.
@@ -95,7 +90,7 @@ Public Class GetLinksFromEngine
     ''' in worker2_DoWork to worker5_DoWork.
     ''' </summary>
     Private Sub worker1_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles worker1.DoWork
-        Dim cheader As CrawlSearchEngine
+        Dim searchcrawler As CrawlSearchEngine
         Dim bw As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
 
         ' Cancellation is read only here, before the first query; stopping partway through a share
@@ -105,24 +100,23 @@ Public Class GetLinksFromEngine
             bw.CancelAsync()
         End If
 
-        Dim chs1 As Chilkat.StringArray = CType(e.Argument, Chilkat.StringArray)
-        Dim chs3 As Chilkat.StringArray
+        Dim urlshare As Chilkat.StringArray = CType(e.Argument, Chilkat.StringArray)
+        Dim foundlinks As Chilkat.StringArray
         Dim i As Integer
-        cheader = New CrawlSearchEngine
+        searchcrawler = New CrawlSearchEngine
 
         ' An empty share (Count 0) skips the loop, and the worker finishes at once.
-        For i = 0 To chs1.Count - 1
+        For i = 0 To urlshare.Count - 1
             If aborttask Then
                 Exit For
             End If
-            chs3 = New Chilkat.StringArray
-            chs3 = cheader.crawl(chs1.GetString(i))
+            foundlinks = searchcrawler.crawl(urlshare.GetString(i))
             ' The lock stops two workers from appending at the same time. It is taken per query,
             ' so the crawl calls themselves still run in parallel.
             SyncLock alluniquelinks
                 Dim j As Integer
-                For j = 0 To chs3.Count - 1
-                    alluniquelinks.Append(chs3.GetString(j))
+                For j = 0 To foundlinks.Count - 1
+                    alluniquelinks.Append(foundlinks.GetString(j))
                 Next
             End SyncLock
 
@@ -134,7 +128,7 @@ Public Class GetLinksFromEngine
     ''' Same body as worker1_DoWork, run on worker2's share.
     ''' </summary>
     Private Sub worker2_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles worker2.DoWork
-        Dim cheader As CrawlSearchEngine
+        Dim searchcrawler As CrawlSearchEngine
         Dim bw As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
 
         If bw.CancellationPending Then
@@ -142,21 +136,20 @@ Public Class GetLinksFromEngine
             bw.CancelAsync()
         End If
 
-        Dim chs1 As Chilkat.StringArray = CType(e.Argument, Chilkat.StringArray)
-        Dim chs3 As Chilkat.StringArray
+        Dim urlshare As Chilkat.StringArray = CType(e.Argument, Chilkat.StringArray)
+        Dim foundlinks As Chilkat.StringArray
         Dim i As Integer
-        cheader = New CrawlSearchEngine
+        searchcrawler = New CrawlSearchEngine
 
-        For i = 0 To chs1.Count - 1
+        For i = 0 To urlshare.Count - 1
             If aborttask Then
                 Exit For
             End If
-            chs3 = New Chilkat.StringArray
-            chs3 = cheader.crawl(chs1.GetString(i))
+            foundlinks = searchcrawler.crawl(urlshare.GetString(i))
             SyncLock alluniquelinks
                 Dim j As Integer
-                For j = 0 To chs3.Count - 1
-                    alluniquelinks.Append(chs3.GetString(j))
+                For j = 0 To foundlinks.Count - 1
+                    alluniquelinks.Append(foundlinks.GetString(j))
                 Next
             End SyncLock
 
@@ -168,7 +161,7 @@ Public Class GetLinksFromEngine
     ''' Same body as worker1_DoWork, run on worker3's share.
     ''' </summary>
     Private Sub worker3_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles worker3.DoWork
-        Dim cheader As CrawlSearchEngine
+        Dim searchcrawler As CrawlSearchEngine
         Dim bw As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
 
         If bw.CancellationPending Then
@@ -176,21 +169,20 @@ Public Class GetLinksFromEngine
             bw.CancelAsync()
         End If
 
-        Dim chs1 As Chilkat.StringArray = CType(e.Argument, Chilkat.StringArray)
-        Dim chs3 As Chilkat.StringArray
+        Dim urlshare As Chilkat.StringArray = CType(e.Argument, Chilkat.StringArray)
+        Dim foundlinks As Chilkat.StringArray
         Dim i As Integer
-        cheader = New CrawlSearchEngine
+        searchcrawler = New CrawlSearchEngine
 
-        For i = 0 To chs1.Count - 1
+        For i = 0 To urlshare.Count - 1
             If aborttask Then
                 Exit For
             End If
-            chs3 = New Chilkat.StringArray
-            chs3 = cheader.crawl(chs1.GetString(i))
+            foundlinks = searchcrawler.crawl(urlshare.GetString(i))
             SyncLock alluniquelinks
                 Dim j As Integer
-                For j = 0 To chs3.Count - 1
-                    alluniquelinks.Append(chs3.GetString(j))
+                For j = 0 To foundlinks.Count - 1
+                    alluniquelinks.Append(foundlinks.GetString(j))
                 Next
             End SyncLock
 
@@ -202,7 +194,7 @@ Public Class GetLinksFromEngine
     ''' Same body as worker1_DoWork, run on worker4's share.
     ''' </summary>
     Private Sub worker4_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles worker4.DoWork
-        Dim cheader As CrawlSearchEngine
+        Dim searchcrawler As CrawlSearchEngine
         Dim bw As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
 
         If bw.CancellationPending Then
@@ -210,21 +202,20 @@ Public Class GetLinksFromEngine
             bw.CancelAsync()
         End If
 
-        Dim chs1 As Chilkat.StringArray = CType(e.Argument, Chilkat.StringArray)
-        Dim chs3 As Chilkat.StringArray
+        Dim urlshare As Chilkat.StringArray = CType(e.Argument, Chilkat.StringArray)
+        Dim foundlinks As Chilkat.StringArray
         Dim i As Integer
-        cheader = New CrawlSearchEngine
+        searchcrawler = New CrawlSearchEngine
 
-        For i = 0 To chs1.Count - 1
+        For i = 0 To urlshare.Count - 1
             If aborttask Then
                 Exit For
             End If
-            chs3 = New Chilkat.StringArray
-            chs3 = cheader.crawl(chs1.GetString(i))
+            foundlinks = searchcrawler.crawl(urlshare.GetString(i))
             SyncLock alluniquelinks
                 Dim j As Integer
-                For j = 0 To chs3.Count - 1
-                    alluniquelinks.Append(chs3.GetString(j))
+                For j = 0 To foundlinks.Count - 1
+                    alluniquelinks.Append(foundlinks.GetString(j))
                 Next
             End SyncLock
 
@@ -235,7 +226,7 @@ Public Class GetLinksFromEngine
     ''' Same body as worker1_DoWork, run on worker5's share.
     ''' </summary>
     Private Sub worker5_DoWork(ByVal sender As System.Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles worker5.DoWork
-        Dim cheader As CrawlSearchEngine
+        Dim searchcrawler As CrawlSearchEngine
         Dim bw As System.ComponentModel.BackgroundWorker = CType(sender, System.ComponentModel.BackgroundWorker)
 
         If bw.CancellationPending Then
@@ -243,21 +234,20 @@ Public Class GetLinksFromEngine
             bw.CancelAsync()
         End If
 
-        Dim chs1 As Chilkat.StringArray = CType(e.Argument, Chilkat.StringArray)
-        Dim chs3 As Chilkat.StringArray
+        Dim urlshare As Chilkat.StringArray = CType(e.Argument, Chilkat.StringArray)
+        Dim foundlinks As Chilkat.StringArray
         Dim i As Integer
-        cheader = New CrawlSearchEngine
+        searchcrawler = New CrawlSearchEngine
 
-        For i = 0 To chs1.Count - 1
+        For i = 0 To urlshare.Count - 1
             If aborttask Then
                 Exit For
             End If
-            chs3 = New Chilkat.StringArray
-            chs3 = cheader.crawl(chs1.GetString(i))
+            foundlinks = searchcrawler.crawl(urlshare.GetString(i))
             SyncLock alluniquelinks
                 Dim j As Integer
-                For j = 0 To chs3.Count - 1
-                    alluniquelinks.Append(chs3.GetString(j))
+                For j = 0 To foundlinks.Count - 1
+                    alluniquelinks.Append(foundlinks.GetString(j))
                 Next
             End SyncLock
 
@@ -293,11 +283,11 @@ Public Class GetLinksFromEngine
     ''' crawlsearchengine was called from the UI thread.
     ''' </summary>
     Private Sub waitingworker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles waitingworker.RunWorkerCompleted
-        Dim fromurll As New FromUrl
-        fromurll.crawlfromsearchengine(vecdata1, alluniquelinks)
-        Dim mis As New MiscClass
+        Dim fromurl As New FromUrl
+        fromurl.crawlfromsearchengine(vecdata1, alluniquelinks)
+        Dim miscclass As New MiscClass
         ' Written only after crawlfromsearchengine returns.
-        mis.updatestatus(CStr(alluniquelinks.Count) & " Links gathered from search engine.", Form1.Status)
+        miscclass.updatestatus(CStr(alluniquelinks.Count) & " Links gathered from search engine.", Form1.Status)
 
     End Sub
 End Class
