@@ -13,15 +13,15 @@ Public Class DetectExtractEmail
         Dim emaillistarray As New StringArray
         emaillistarray.Unique = True
         Dim emailcollection As MatchCollection
-        Dim await As Regex
+        Dim emailregex As Regex
         Dim returntext As String
         If filemode = True Then
             returntext = File.ReadAllText(stringtext)
         Else
             returntext = stringtext
         End If
-        await = New Regex("\b[\d!#$%&'*+./=?_`a-z{|}~^-]+@[\d.a-z-]+\.[a-z]{2,6}\b", RegexOptions.IgnoreCase)
-        emailcollection = await.Matches(returntext)
+        emailregex = New Regex("\b[\d!#$%&'*+./=?_`a-z{|}~^-]+@[\d.a-z-]+\.[a-z]{2,6}\b", RegexOptions.IgnoreCase)
+        emailcollection = emailregex.Matches(returntext)
         For Each emaillistitem As Match In emailcollection
             emaillistarray.Append(emaillistitem.Value)
         Next
@@ -40,13 +40,12 @@ Public Class DetectExtractEmail
             Me.worker.CancelAsync()
         End If
         Dim vecdata As TypeClass.vecdata = CType(e.Argument, TypeClass.vecdata)
-        Dim stringtext As String = vecdata.filename
         Dim emaillistarray As New StringArray
         emaillistarray.Unique = True
-        Dim textfromfile As String = File.ReadAllText(stringtext)
+        Dim textfromfile As String = File.ReadAllText(vecdata.filename)
         Dim matchemaillist As MatchCollection = extractregularexpression(textfromfile)
         Dim emailidtoadd As String
-        Dim linecount As Integer = matchemaillist.Count
+        Dim matchcount As Integer = matchemaillist.Count
         Dim num As Integer = 0
         For Each MyMatch As Match In matchemaillist
             If aborttask = True Then
@@ -62,7 +61,7 @@ Public Class DetectExtractEmail
                 End If
                 emailidtoadd = emailidtoadd & ",From File"
                 ' progressbar update
-                worker.ReportProgress(CInt(num / linecount * 100), emailidtoadd)
+                worker.ReportProgress(CInt(num / matchcount * 100), emailidtoadd)
 
             End If
         Next
@@ -81,9 +80,9 @@ abortpoint:
         miscclass.updatestatus("Task has been cancelled.", Form1.Status)
     End Sub
 
-    Public Function extractregularexpression(ByVal sha As String) As MatchCollection
-        Dim await As New Regex("\b[\d._a-z-]+@[\d.a-z-]+\.[a-z]{2,6}", RegexOptions.IgnoreCase)
-        Dim emailcollection As MatchCollection = await.Matches(sha)
+    Public Function extractregularexpression(ByVal htmltext As String) As MatchCollection
+        Dim emailregex As New Regex("\b[\d._a-z-]+@[\d.a-z-]+\.[a-z]{2,6}", RegexOptions.IgnoreCase)
+        Dim emailcollection As MatchCollection = emailregex.Matches(htmltext)
 
         Return emailcollection
     End Function
@@ -116,8 +115,8 @@ abortpoint:
         Dim s As String = File.ReadAllText(filename)
         Try
             Dim MyMatch As Match
-            Dim await As New Regex("(?:\b(?:(?:http|https)://|www\.)[\d.a-z-]+\.[a-z]{2,6}(?:/[!$'()*+,._a-z-]+){0,9}(?:/[!$'()*+,._a-z-]+)?(?:\?[!$&'()*+,.=_a-z-]*)?)+", RegexOptions.IgnoreCase)
-            MyMatch = await.Match(s)
+            Dim linkregex As New Regex("(?:\b(?:(?:http|https)://|www\.)[\d.a-z-]+\.[a-z]{2,6}(?:/[!$'()*+,._a-z-]+){0,9}(?:/[!$'()*+,._a-z-]+)?(?:\?[!$&'()*+,.=_a-z-]*)?)+", RegexOptions.IgnoreCase)
+            MyMatch = linkregex.Match(s)
             Do While MyMatch.Success
                 If MyMatch.Value.Contains("://") Then
                     finalstringarray.Append(MyMatch.Value)
