@@ -7,11 +7,11 @@ Public Class SearchEngine
     Public Function getgooglelink(ByVal startind As Integer, ByVal endind As Integer, ByVal searchkey As String) As Chilkat.StringArray
         Dim alllinkarray As New Chilkat.StringArray
         searchkey = searchkey.Replace(" ", "+")
-        Dim companyurl As String = "http://www.google.com/search?q=[car]&num=100&hl=en&lr=&ie=UTF-8&oe=UTF-8&as_qdr=all&start=[start]&sa=N"
+        Dim searchurl As String = "http://www.google.com/search?q=[car]&num=100&hl=en&lr=&ie=UTF-8&oe=UTF-8&as_qdr=all&start=[start]&sa=N"
         For j As Integer = startind To endind - 1 Step 100
-            Dim cu As String = companyurl.Replace("[car]", searchkey)
-            cu = cu.Replace("[start]", j)
-            alllinkarray.Append(cu)
+            Dim pageurl As String = searchurl.Replace("[car]", searchkey)
+            pageurl = pageurl.Replace("[start]", j)
+            alllinkarray.Append(pageurl)
         Next
         Return alllinkarray
     End Function
@@ -29,19 +29,19 @@ Public Class SearchEngine
         For i As Integer = 0 To enginenames.Count - 1
             Dim enginename As String = enginenames.GetString(i)
             Dim searchengine As String = enginename.Split(",")(0)
-            Dim y As Integer = enginename.Split(",")(1)
-            Dim cut As Integer = enginename.Split(",")(2)
+            Dim first As Integer = enginename.Split(",")(1)
+            Dim last As Integer = enginename.Split(",")(2)
             Dim xmlresult As Chilkat.Xml = xmlengine.FindNextRecord("name", searchengine)
             Dim searchurl As String = xmlresult.GetChildContent("url")
-            Dim step1 As Integer = xmlresult.GetChildContent("step")
+            Dim stepsize As Integer = xmlresult.GetChildContent("step")
             ' [start] receives j+1 and [ind] receives CInt(j/10)+1. With 0, 30 and a step of 10, j
             ' takes 0, 10 and 20, giving start 1, 11, 21 and ind 1, 2, 3. CInt rounds halves to
             ' even, so j=15 gives ind 3.
-            For j As Integer = y To cut - 1 Step step1
-                Dim searchcategory As String = searchurl.Replace("[car]", searchkey)
-                searchcategory = searchcategory.Replace("[start]", j + 1)
-                searchcategory = searchcategory.Replace("[ind]", CInt(j / 10) + 1)
-                alllinkarray.Append(searchcategory)
+            For j As Integer = first To last - 1 Step stepsize
+                Dim pageurl As String = searchurl.Replace("[car]", searchkey)
+                pageurl = pageurl.Replace("[start]", j + 1)
+                pageurl = pageurl.Replace("[ind]", CInt(j / 10) + 1)
+                alllinkarray.Append(pageurl)
             Next
         Next
         Return alllinkarray
@@ -53,12 +53,12 @@ Public Class SearchEngine
     Public Function getbinglink(ByVal startind As Integer, ByVal endind As Integer, ByVal searchkey As String) As Chilkat.StringArray
         Dim alllinkarray As New Chilkat.StringArray
         searchkey = searchkey.Replace(" ", "+")
-        Dim companyurl As String = "http://www.bing.com/search?q=[car]&first=[start]&FORM=PERE[ind]"
+        Dim searchurl As String = "http://www.bing.com/search?q=[car]&first=[start]&FORM=PERE[ind]"
         For j As Integer = startind To endind - 1 Step 10
-            Dim cu As String = companyurl.Replace("[car]", searchkey)
-            cu = cu.Replace("[start]", j)
-            cu = cu.Replace("[ind]", CInt(j / 10) + 1)
-            alllinkarray.Append(cu)
+            Dim pageurl As String = searchurl.Replace("[car]", searchkey)
+            pageurl = pageurl.Replace("[start]", j)
+            pageurl = pageurl.Replace("[ind]", CInt(j / 10) + 1)
+            alllinkarray.Append(pageurl)
         Next
         Return alllinkarray
     End Function
