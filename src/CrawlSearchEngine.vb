@@ -6,8 +6,6 @@ Public Class CrawlSearchEngine
     Public Function crawl(ByVal urllist As String) As StringArray
         Dim counter As Integer
         Dim finalurllist As New StringArray
-        Dim nexturllist As New StringArray
-        nexturllist.Unique = True
         spider.Initialize(urllist)
         Dim nextStatus As Boolean = spider.CrawlNext()
         If nextStatus = True Then
