@@ -9,8 +9,8 @@ Public Class CrawlUrl
         Dim returndata As New TypeClass.crawldata
         Dim counter As Integer
         Dim finalemaillist As New StringArray
-        Dim nexturllist As New StringArray
-        nexturllist.Unique = True
+        Dim seenemaillist As New StringArray
+        seenemaillist.Unique = True
         spider.Initialize(urllist)
         Dim nextStatus As Boolean = spider.CrawlNext()
         If nextStatus = True Then
@@ -18,8 +18,8 @@ Public Class CrawlUrl
             Dim matchemaillist As System.Text.RegularExpressions.MatchCollection = extractmail.extractregularexpression(spider.LastHtml)
             For Each MyMatch As System.Text.RegularExpressions.Match In matchemaillist
                 finalemailid = MyMatch.Value
-                If Not nexturllist.Contains(finalemailid) Then
-                    nexturllist.Append(finalemailid)
+                If Not seenemaillist.Contains(finalemailid) Then
+                    seenemaillist.Append(finalemailid)
                     finalemailid = extractmail.emailvalidity(finalemailid, vecdata1.checkmx, vecdata1.check100)
                 Else
                     finalemailid = "none"
