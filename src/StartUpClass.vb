@@ -5,8 +5,8 @@ Public Class StartUpClass
     ''' </summary>
     Private vecdata1 As TypeClass.vecdata
     Public Function returnstartup(ByVal configfilename As String) As TypeClass.vecdata
-        Dim arraystep() As String = System.IO.File.ReadAllLines(configfilename)
-        For Each line As String In arraystep
+        Dim configlines() As String = System.IO.File.ReadAllLines(configfilename)
+        For Each line As String In configlines
             Dim linesplit() As String = line.Split(":")
             ' Lines without a colon are skipped, unknown keys are ignored, and a repeated key
             ' overwrites the earlier value.
