@@ -35,8 +35,8 @@ Public Class UpdateListViewClass
                         item.SubItems.Add(hundredvalid)
                     End If
                 End If
-                Dim sorc As String = emaillistarray(3)
-                item.SubItems.Add(sorc)
+                Dim source As String = emaillistarray(3)
+                item.SubItems.Add(source)
                 item.SubItems.Add(s.Split("@")(1))
                 ' Every new row starts as "Not Filtered". The exports select only rows whose
                 ' column 7 reads "Filtered" or "Skipped".
